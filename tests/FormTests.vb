@@ -1,0 +1,99 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports Xunit
+
+' The tests show forms: one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class MyWinPocketTests
+
+    <Fact>
+    Public Sub LoadListsTheNamesOfData()
+        Using form As New MyWinPocket.Form1
+            form.Show()
+            Button(form, "Load").PerformClick()
+            Dim names = form.Controls.OfType(Of ListBox)().Single().Items.Cast(Of String)()
+            Assert.Equal({"Pippo", "Pluto", "Paperino"}, names)
+        End Using
+    End Sub
+
+    Friend Shared Function Button(ByVal form As Form, ByVal text As String) As Button
+        Return form.Controls.OfType(Of Button)().Single(Function(b) b.Text = text)
+    End Function
+
+End Class
+
+Public Class PocketWebserviceTests
+
+    Const Url As String = "http://dataserver.example/SQLCEWS/Workshop.asmx"
+
+    Shared Sub New()
+        WebRequest.DefaultWebProxy = StartService()
+    End Sub
+
+    ' Starts a stand-in of the web service on a free local port; returns a proxy setting for it.
+    Shared Function StartService() As WebProxy
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Dim service As New WorkshopService.Service(port)
+        Return New WebProxy("http://127.0.0.1:" & port)
+    End Function
+
+    Shared Function Grid(ByVal form As Form) As DataGrid
+        Return form.Controls.OfType(Of DataGrid)().Single()
+    End Function
+
+    Shared Sub AssertUsers(ByVal form As Form)
+        Dim users As DataTable = Grid(form).DataSource
+        Assert.Equal({"Anna", "Bruno", "Carla"}, users.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Name"))))
+        Assert.Equal("Refreshing", form.Controls.OfType(Of Label)().Single().Text)
+    End Sub
+
+    <Fact>
+    Public Sub CallFillsTheGridWithTheUsers()
+        Using form As New PocketWebservice.Form1
+            form.Show()
+            MyWinPocketTests.Button(form, "Call").PerformClick()
+            AssertUsers(form)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CallAsyncFillsTheGridOnceItsCallbackHasRun()
+        Using form As New PocketWebservice.Form1
+            form.Show()
+            MyWinPocketTests.Button(form, "Call Async").PerformClick()
+            Dim deadline As DateTime = DateTime.Now.AddSeconds(30)
+            Do While Grid(form).DataSource Is Nothing AndAlso DateTime.Now < deadline
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            Loop
+            AssertUsers(form)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClearAfterACallUnbindsTheGrid()
+        Using form As New PocketWebservice.Form1
+            form.Show()
+            MyWinPocketTests.Button(form, "Call").PerformClick()
+            MyWinPocketTests.Button(form, "Clear").PerformClick()
+            Assert.Null(Grid(form).DataSource)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpdateUgiUserReplacesChangedAndAddsNewUsers()
+        ' A stand-in of its own, so the other tests still see the data file's users.
+        Dim ws As New PocketWebservice.Workshop.DataService With {.Url = Url, .Proxy = StartService()}
+        Dim ds As DataSet = ws.GetUgiUser()
+        ds.Tables(0).Rows.Find(2)("Name") = "Bruna"
+        ds.Tables(0).Rows.Add(4, "Dario")
+        ws.UpdateUgiUser(ds)
+        Dim users As DataTable = ws.GetUgiUser().Tables(0)
+        Assert.Equal({"Anna", "Bruna", "Carla", "Dario"}, users.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Name"))))
+    End Sub
+
+End Class
