@@ -45,9 +45,13 @@ Public Class PocketWebserviceTests
         Return form.Controls.OfType(Of DataGrid)().Single()
     End Function
 
+    Shared Function Names(ByVal users As DataTable) As IEnumerable(Of String)
+        Return users.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Name")))
+    End Function
+
     Shared Sub AssertUsers(ByVal form As Form)
         Dim users As DataTable = Grid(form).DataSource
-        Assert.Equal({"Anna", "Bruno", "Carla"}, users.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Name"))))
+        Assert.Equal({"Anna", "Bruno", "Carla"}, Names(users))
         Assert.Equal("Refreshing", form.Controls.OfType(Of Label)().Single().Text)
     End Sub
 
@@ -93,7 +97,7 @@ Public Class PocketWebserviceTests
         ds.Tables(0).Rows.Add(4, "Dario")
         ws.UpdateUgiUser(ds)
         Dim users As DataTable = ws.GetUgiUser().Tables(0)
-        Assert.Equal({"Anna", "Bruna", "Carla", "Dario"}, users.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Name"))))
+        Assert.Equal({"Anna", "Bruna", "Carla", "Dario"}, Names(users))
     End Sub
 
 End Class
