@@ -5,6 +5,14 @@ Imports Xunit
 ' The tests show forms: one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
+Module Forms
+
+    Function Button(ByVal form As Form, ByVal text As String) As Button
+        Return form.Controls.OfType(Of Button)().Single(Function(b) b.Text = text)
+    End Function
+
+End Module
+
 Public Class MyWinPocketTests
 
     <Fact>
@@ -16,10 +24,6 @@ Public Class MyWinPocketTests
             Assert.Equal({"Pippo", "Pluto", "Paperino"}, names)
         End Using
     End Sub
-
-    Friend Shared Function Button(ByVal form As Form, ByVal text As String) As Button
-        Return form.Controls.OfType(Of Button)().Single(Function(b) b.Text = text)
-    End Function
 
 End Class
 
@@ -59,7 +63,7 @@ Public Class PocketWebserviceTests
     Public Sub CallFillsTheGridWithTheUsers()
         Using form As New PocketWebservice.Form1
             form.Show()
-            MyWinPocketTests.Button(form, "Call").PerformClick()
+            Button(form, "Call").PerformClick()
             AssertUsers(form)
         End Using
     End Sub
@@ -68,7 +72,7 @@ Public Class PocketWebserviceTests
     Public Sub CallAsyncFillsTheGridOnceItsCallbackHasRun()
         Using form As New PocketWebservice.Form1
             form.Show()
-            MyWinPocketTests.Button(form, "Call Async").PerformClick()
+            Button(form, "Call Async").PerformClick()
             Dim deadline As DateTime = DateTime.Now.AddSeconds(30)
             Do While Grid(form).DataSource Is Nothing AndAlso DateTime.Now < deadline
                 Application.DoEvents()
@@ -82,8 +86,8 @@ Public Class PocketWebserviceTests
     Public Sub ClearAfterACallUnbindsTheGrid()
         Using form As New PocketWebservice.Form1
             form.Show()
-            MyWinPocketTests.Button(form, "Call").PerformClick()
-            MyWinPocketTests.Button(form, "Clear").PerformClick()
+            Button(form, "Call").PerformClick()
+            Button(form, "Clear").PerformClick()
             Assert.Null(Grid(form).DataSource)
         End Using
     End Sub
