@@ -35,15 +35,29 @@ Public Class PocketWebserviceTests
         WebRequest.DefaultWebProxy = StartService()
     End Sub
 
-    ' Starts a stand-in of the web service on a free local port; returns a proxy setting for it.
-    Shared Function StartService() As WebProxy
+    ' A local port that nothing listens on.
+    Shared Function FreePort() As Integer
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        FreePort = CType(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
+    End Function
+
+    ' Starts a stand-in of the web service on a free local port; returns a proxy setting for it.
+    Shared Function StartService() As WebProxy
+        Dim port As Integer = FreePort()
         Dim service As New WorkshopService.Service(port)
         Return New WebProxy("http://127.0.0.1:" & port)
     End Function
+
+    ' Runs the form's messages until the condition holds, 30 seconds at most.
+    Shared Sub WaitUntil(ByVal condition As Func(Of Boolean))
+        Dim deadline As DateTime = DateTime.Now.AddSeconds(30)
+        Do Until condition() OrElse DateTime.Now > deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
 
     Shared Function Grid(ByVal form As Form) As DataGrid
         Return form.Controls.OfType(Of DataGrid)().Single()
@@ -73,13 +87,44 @@ Public Class PocketWebserviceTests
         Using form As New PocketWebservice.Form1
             form.Show()
             Button(form, "Call Async").PerformClick()
-            Dim deadline As DateTime = DateTime.Now.AddSeconds(30)
-            Do While Grid(form).DataSource Is Nothing AndAlso DateTime.Now < deadline
-                Application.DoEvents()
-                Threading.Thread.Sleep(10)
-            Loop
+            WaitUntil(Function() Grid(form).DataSource IsNot Nothing)
             AssertUsers(form)
         End Using
+    End Sub
+
+    ' The message box that a failed call shows, once it is open.
+    Shared Function MessageBoxOf(ByVal form As Form) As Form
+        Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot form)
+    End Function
+
+    <Fact>
+    Public Sub CallsWithTheServiceDownShowTheError()
+        Dim saved As IWebProxy = WebRequest.DefaultWebProxy
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & FreePort())
+        Try
+            Using form As New PocketWebservice.Form1, closer As New Timer With {.Interval = 50}
+                Dim closed As Integer = 0
+                AddHandler closer.Tick, Sub()
+                                            Dim box As Form = MessageBoxOf(form)
+                                            If box Is Nothing Then Return
+                                            closer.Stop()
+                                            box.Invoke(New MethodInvoker(AddressOf box.Close))
+                                            closed += 1
+                                        End Sub
+                form.Show()
+                closer.Start()
+                ' Call's message box is modal on this thread: the click returns once it is closed.
+                Button(form, "Call").PerformClick()
+                Assert.Equal(1, closed)
+                closer.Start()
+                Button(form, "Call Async").PerformClick()
+                WaitUntil(Function() closed = 2)
+                Assert.Equal(2, closed)
+                Assert.Null(Grid(form).DataSource)
+            End Using
+        Finally
+            WebRequest.DefaultWebProxy = saved
+        End Try
     End Sub
 
     <Fact>

@@ -32,7 +32,12 @@ Partial Public Class Form1
         ws.Url = "http://dataserver.example/SQLCEWS/Workshop.asmx"
         ' Blocks the UI thread until the reply arrives, so the label text set above is not
         ' painted before the call returns.
-        DataGrid1.DataSource = ws.GetUgiUser.Tables(0)
+        Try
+            DataGrid1.DataSource = ws.GetUgiUser.Tables(0)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+            Exit Sub
+        End Try
         Label1.Text = "Call finished"
         DataGrid1.Refresh()
         Label1.Text = "Refreshing"
@@ -44,7 +49,7 @@ Partial Public Class Form1
 
         Label1.Text = "Calling web service"
         ws1.Url = "http://dataserver.example/SQLCEWS/Workshop.asmx"
-        Dim ar As System.IAsyncResult = ws1.BeginGetUgiUser(AddressOf MyAsyncCallback, Nothing)
+        Dim ar As System.IAsyncResult = ws1.BeginGetUgiUser(AddressOf MyAsyncCallback, ws1)
         Label1.Text = "Web service called"
 
 
@@ -57,11 +62,11 @@ Partial Public Class Form1
 
     Public Sub MyAsyncCallback(ByVal ar As IAsyncResult)
 
-        ds = ws.EndGetUgiUser(ar)
-
         Dim d As System.EventHandler = AddressOf Response
 
         Try
+            ' The call is ended on the proxy that started it, handed on as the state.
+            ds = CType(ar.AsyncState, Workshop.DataService).EndGetUgiUser(ar)
             ' MyAsyncCallback runs on a worker thread, so the grid update goes through Invoke
             ' to run Response on the UI thread instead of touching controls here.
             DataGrid1.Invoke(d)
