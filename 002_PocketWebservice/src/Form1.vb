@@ -49,7 +49,7 @@ Partial Public Class Form1
 
         Label1.Text = "Calling web service"
         ws1.Url = "http://dataserver.example/SQLCEWS/Workshop.asmx"
-        Dim ar As System.IAsyncResult = ws1.BeginGetUgiUser(AddressOf MyAsyncCallback, ws1)
+        ws1.BeginGetUgiUser(AddressOf MyAsyncCallback, ws1)
         Label1.Text = "Web service called"
 
 
