@@ -17,8 +17,8 @@ Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' Each click builds a fresh data object, so the list box is rebound every time.
-        Dim SqlAdp As New MyObject.Data
-        ListBox1.DataSource = SqlAdp.Ar
+        Dim data As New MyObject.Data
+        ListBox1.DataSource = data.Ar
     End Sub
 
 End Class
